@@ -326,7 +326,7 @@ Public Module SeltetecPrinterNative
                             ByVal nNumberOfSymbols As Long, _
                             ByVal nOptionalID As Long, _
                             ByVal nRotation As Long, _
-                            ByVal pData As String) As Boolean
+                            <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintCode49_x86 Lib "BXLLAPI.dll" Alias "PrintCode49" (ByVal nHorizontalPos As Long, _
                             ByVal nVerticalPos As Long, _
                             ByVal nNarrowBarWidth As Long, _
@@ -335,7 +335,7 @@ Public Module SeltetecPrinterNative
                             ByVal nHRI As Long, _
                             ByVal nStarting As Long, _
                             ByVal nRotation As Long, _
-                            ByVal pData As String) As Boolean
+                            <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintCODABLOCK_x86 Lib "BXLLAPI.dll" Alias "PrintCODABLOCK" (ByVal nHorizontalPos As Long, _
                                 ByVal nVerticalPos As Long, _
                                 ByVal nNarrowBarWidth As Long, _
@@ -343,22 +343,22 @@ Public Module SeltetecPrinterNative
                                 ByVal nBarHeight As Long, _
                                 ByVal nSecurity As Long, _
                                 ByVal nDataColumns As Long, _
-                                ByVal pMode As String, _
+                                <MarshalAs(UnmanagedType.LPStr)> ByVal pMode As String, _
                                 ByVal nRowsEncode As Long, _
                                 ByVal nRotation As Long, _
-                                ByVal pData As String) As Boolean
+                                <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintMicroPDF_x86 Lib "BXLLAPI.dll" Alias "PrintMicroPDF" (ByVal nHorizontalPos As Long, _
                                 ByVal nVerticalPos As Long, _
                                 ByVal nModuleWidth As Long, _
                                 ByVal nBarHeight As Long, _
                                 ByVal nMode As Long, _
                                 ByVal nRotation As Long, _
-                                ByVal pData As String) As Boolean
+                                <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintIMB_x86 Lib "BXLLAPI.dll" Alias "PrintIMB" (ByVal nHorizontalPos As Long, _
                             ByVal nVerticalPos As Long, _
                             ByVal nRotation As Long, _
                             ByVal nHRI As Long, _
-                            ByVal pData As String) As Boolean
+                            <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintMSIBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintMSIBarcode" (ByVal nHorizontalPos As Long, _
                                     ByVal nVerticalPos As Long, _
                                     ByVal nNarrowBarWidth As Long, _
@@ -368,7 +368,7 @@ Public Module SeltetecPrinterNative
                                     ByVal nCheckdigitHRI As Long, _
                                     ByVal nRotation As Long, _
                                     ByVal nHRI As Long, _
-                                    ByVal pData As String) As Boolean
+                                    <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintPlesseyBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintPlesseyBarcode" (ByVal nHorizontalPos As Long, _
                                             ByVal nVerticalPos As Long, _
                                             ByVal nNarrowBarWidth As Long, _
@@ -377,7 +377,7 @@ Public Module SeltetecPrinterNative
                                             ByVal nCheckdigitHRI As Long, _
                                             ByVal nRotation As Long, _
                                             ByVal nHRI As Long, _
-                                            ByVal pData As String) As Boolean
+                                            <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintTLC39Barcode_x86 Lib "BXLLAPI.dll" Alias "PrintTLC39Barcode" (ByVal nHorizontalPos As Long, _
                                     ByVal nVerticalPos As Long, _
                                     ByVal nNarrowBarWidth As Long, _
@@ -386,7 +386,7 @@ Public Module SeltetecPrinterNative
                                     ByVal nPDF417Height As Long, _
                                     ByVal nPDF417narrowbarWidth As Long, _
                                     ByVal nRotation As Long, _
-                                    ByVal pData As String) As Boolean
+                                    <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintRSSBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintRSSBarcode" (ByVal nHorizontalPos As Long, _
                                                 ByVal nVerticalPos As Long, _
                                                 ByVal nRssType As Long, _
@@ -395,7 +395,7 @@ Public Module SeltetecPrinterNative
                                                 ByVal nBarcodeHeight As Long, _
                                                 ByVal nSegmentWidth As Long, _
                                                 ByVal nRotation As Long, _
-                                                ByVal pData As String) As Boolean
+                                                <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     ''' <summary>
     ''' The bitmap is named by file path, so the file is read by the DLL, not by this process;
     ''' an ANSI path cannot name files whose names fall outside the system code page.
