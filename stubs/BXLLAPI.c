@@ -10,6 +10,7 @@
 #define _GNU_SOURCE
 #include <errno.h>
 #include <fcntl.h>
+#include <limits.h>
 #include <netdb.h>
 #include <poll.h>
 #include <stdarg.h>
@@ -124,26 +125,23 @@ static int ask(const char *name) {
     return n ? atoi(buf) : -1;
 }
 
-/* The named file's bytes and their count, or NULL when it can't be read. */
-static char *slurp(const char *path, long *size) {
+/* Reads the named file, then sends the line head with the file's byte count as its last field, the
+   file's bytes and CR LF; False when the file can't be read. */
+static BOOL image(const char *head, const char *path) {
     FILE *f = fopen(path, "rb");
     char *data = NULL;
-    if (f && fseek(f, 0, SEEK_END) == 0 && (*size = ftell(f)) >= 0) {
+    long size = -1;
+    if (f && fseek(f, 0, SEEK_END) == 0 && (size = ftell(f)) >= 0) {
         rewind(f);
-        data = malloc(*size + 1);
-        if (fread(data, 1, *size, f) != (size_t)*size) {
+        data = malloc(size + 1);
+        if (fread(data, 1, size, f) != (size_t)size) {
             free(data);
             data = NULL;
         }
     }
     if (f) fclose(f);
     if (!data) fail("cannot read", path);
-    return data;
-}
-
-/* After the image's line is sent, sends the file's bytes and CR LF. */
-static BOOL then_bytes(BOOL sent, char *data, long size) {
-    BOOL ok = sent && send_bytes(data, size) && send_bytes("\r\n", 2);
+    BOOL ok = data && line("%s,%ld", head, size) && send_bytes(data, size) && send_bytes("\r\n", 2);
     free(data);
     return ok;
 }
@@ -407,29 +405,29 @@ API BOOL PrintCircle(int x, int y, int diameter, int multi) {
 }
 
 API BOOL PrintImageLib(int x, int y, const char *file, int dither, BOOL compress) {
-    long size;
-    char *data = slurp(file, &size);
-    return data && then_bytes(line("PrintImageLib,%d,%d,%s,%d,%d,%ld", x, y, file, dither, B(compress), size), data, size);
+    char head[PATH_MAX + 64];
+    snprintf(head, sizeof head, "PrintImageLib,%d,%d,%s,%d,%d", x, y, file, dither, B(compress));
+    return image(head, file);
 }
 
 API BOOL PrintImageLibW(int x, int y, const uint16_t *file, int dither, int compress) {
-    long size;
+    char head[PATH_MAX + 64];
     const char *path = utf8(file);
-    char *data = slurp(path, &size);
-    return data && then_bytes(line("PrintImageLibW,%d,%d,%s,%d,%d,%ld", x, y, path, dither, compress, size), data, size);
+    snprintf(head, sizeof head, "PrintImageLibW,%d,%d,%s,%d,%d", x, y, path, dither, compress);
+    return image(head, path);
 }
 
 API BOOL PrintImageLZMA(int x, int y, const char *file, int dither) {
-    long size;
-    char *data = slurp(file, &size);
-    return data && then_bytes(line("PrintImageLZMA,%d,%d,%s,%d,%ld", x, y, file, dither, size), data, size);
+    char head[PATH_MAX + 64];
+    snprintf(head, sizeof head, "PrintImageLZMA,%d,%d,%s,%d", x, y, file, dither);
+    return image(head, file);
 }
 
 API BOOL PrintImageLZMAW(int x, int y, const uint16_t *file, int dither) {
-    long size;
+    char head[PATH_MAX + 64];
     const char *path = utf8(file);
-    char *data = slurp(path, &size);
-    return data && then_bytes(line("PrintImageLZMAW,%d,%d,%s,%d,%ld", x, y, path, dither, size), data, size);
+    snprintf(head, sizeof head, "PrintImageLZMAW,%d,%d,%s,%d", x, y, path, dither);
+    return image(head, path);
 }
 
 /* ---- Raw data ---- */
