@@ -317,35 +317,35 @@ Public Module SeltetecPrinterNative
                         ByVal nYPos As Integer, _
                         ByVal nMode As Integer, _
                         <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintAztec_x86 Lib "BXLLAPI.dll" Alias "PrintAztec" (ByVal nHorizontalPos As Long, _
-                            ByVal nVerticalPos As Long, _
-                            ByVal nBarcodeSize As Long, _
-                            ByVal nExtendedChannel As Long, _
-                            ByVal nEccSymbol As Long, _
-                            ByVal nMenuSymbol As Long, _
-                            ByVal nNumberOfSymbols As Long, _
-                            ByVal nOptionalID As Long, _
-                            ByVal nRotation As Long, _
+    Public Declare Function PrintAztec_x86 Lib "BXLLAPI.dll" Alias "PrintAztec" (ByVal nHorizontalPos As Integer, _
+                            ByVal nVerticalPos As Integer, _
+                            ByVal nBarcodeSize As Integer, _
+                            ByVal nExtendedChannel As Integer, _
+                            ByVal nEccSymbol As Integer, _
+                            ByVal nMenuSymbol As Integer, _
+                            ByVal nNumberOfSymbols As Integer, _
+                            ByVal nOptionalID As Integer, _
+                            ByVal nRotation As Integer, _
                             <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintCode49_x86 Lib "BXLLAPI.dll" Alias "PrintCode49" (ByVal nHorizontalPos As Long, _
-                            ByVal nVerticalPos As Long, _
-                            ByVal nNarrowBarWidth As Long, _
-                            ByVal nWideBarWidth As Long, _
-                            ByVal nBarHeight As Long, _
-                            ByVal nHRI As Long, _
-                            ByVal nStarting As Long, _
-                            ByVal nRotation As Long, _
+    Public Declare Function PrintCode49_x86 Lib "BXLLAPI.dll" Alias "PrintCode49" (ByVal nHorizontalPos As Integer, _
+                            ByVal nVerticalPos As Integer, _
+                            ByVal nNarrowBarWidth As Integer, _
+                            ByVal nWideBarWidth As Integer, _
+                            ByVal nBarHeight As Integer, _
+                            ByVal nHRI As Integer, _
+                            ByVal nStarting As Integer, _
+                            ByVal nRotation As Integer, _
                             <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintCODABLOCK_x86 Lib "BXLLAPI.dll" Alias "PrintCODABLOCK" (ByVal nHorizontalPos As Long, _
-                                ByVal nVerticalPos As Long, _
-                                ByVal nNarrowBarWidth As Long, _
-                                ByVal nWideBarWidth As Long, _
-                                ByVal nBarHeight As Long, _
-                                ByVal nSecurity As Long, _
-                                ByVal nDataColumns As Long, _
+    Public Declare Function PrintCODABLOCK_x86 Lib "BXLLAPI.dll" Alias "PrintCODABLOCK" (ByVal nHorizontalPos As Integer, _
+                                ByVal nVerticalPos As Integer, _
+                                ByVal nNarrowBarWidth As Integer, _
+                                ByVal nWideBarWidth As Integer, _
+                                ByVal nBarHeight As Integer, _
+                                ByVal nSecurity As Integer, _
+                                ByVal nDataColumns As Integer, _
                                 <MarshalAs(UnmanagedType.LPStr)> ByVal pMode As String, _
-                                ByVal nRowsEncode As Long, _
-                                ByVal nRotation As Long, _
+                                ByVal nRowsEncode As Integer, _
+                                ByVal nRotation As Integer, _
                                 <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintMicroPDF_x86 Lib "BXLLAPI.dll" Alias "PrintMicroPDF" (ByVal nHorizontalPos As Long, _
                                 ByVal nVerticalPos As Long, _
@@ -359,33 +359,33 @@ Public Module SeltetecPrinterNative
                             ByVal nRotation As Long, _
                             ByVal nHRI As Long, _
                             <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintMSIBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintMSIBarcode" (ByVal nHorizontalPos As Long, _
-                                    ByVal nVerticalPos As Long, _
-                                    ByVal nNarrowBarWidth As Long, _
-                                    ByVal nWideBarWidth As Long, _
-                                    ByVal nBarHeight As Long, _
-                                    ByVal nCheckdigit As Long, _
-                                    ByVal nCheckdigitHRI As Long, _
-                                    ByVal nRotation As Long, _
-                                    ByVal nHRI As Long, _
+    Public Declare Function PrintMSIBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintMSIBarcode" (ByVal nHorizontalPos As Integer, _
+                                    ByVal nVerticalPos As Integer, _
+                                    ByVal nNarrowBarWidth As Integer, _
+                                    ByVal nWideBarWidth As Integer, _
+                                    ByVal nBarHeight As Integer, _
+                                    ByVal nCheckdigit As Integer, _
+                                    ByVal nCheckdigitHRI As Integer, _
+                                    ByVal nRotation As Integer, _
+                                    ByVal nHRI As Integer, _
                                     <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintPlesseyBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintPlesseyBarcode" (ByVal nHorizontalPos As Long, _
-                                            ByVal nVerticalPos As Long, _
-                                            ByVal nNarrowBarWidth As Long, _
-                                            ByVal nWideBarWidth As Long, _
-                                            ByVal nBarHeight As Long, _
-                                            ByVal nCheckdigitHRI As Long, _
-                                            ByVal nRotation As Long, _
-                                            ByVal nHRI As Long, _
+    Public Declare Function PrintPlesseyBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintPlesseyBarcode" (ByVal nHorizontalPos As Integer, _
+                                            ByVal nVerticalPos As Integer, _
+                                            ByVal nNarrowBarWidth As Integer, _
+                                            ByVal nWideBarWidth As Integer, _
+                                            ByVal nBarHeight As Integer, _
+                                            ByVal nCheckdigitHRI As Integer, _
+                                            ByVal nRotation As Integer, _
+                                            ByVal nHRI As Integer, _
                                             <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
-    Public Declare Function PrintTLC39Barcode_x86 Lib "BXLLAPI.dll" Alias "PrintTLC39Barcode" (ByVal nHorizontalPos As Long, _
-                                    ByVal nVerticalPos As Long, _
-                                    ByVal nNarrowBarWidth As Long, _
-                                    ByVal nWideBarWidth As Long, _
-                                    ByVal nBarHeight As Long, _
-                                    ByVal nPDF417Height As Long, _
-                                    ByVal nPDF417narrowbarWidth As Long, _
-                                    ByVal nRotation As Long, _
+    Public Declare Function PrintTLC39Barcode_x86 Lib "BXLLAPI.dll" Alias "PrintTLC39Barcode" (ByVal nHorizontalPos As Integer, _
+                                    ByVal nVerticalPos As Integer, _
+                                    ByVal nNarrowBarWidth As Integer, _
+                                    ByVal nWideBarWidth As Integer, _
+                                    ByVal nBarHeight As Integer, _
+                                    ByVal nPDF417Height As Integer, _
+                                    ByVal nPDF417narrowbarWidth As Integer, _
+                                    ByVal nRotation As Integer, _
                                     <MarshalAs(UnmanagedType.LPStr)> ByVal pData As String) As Boolean
     Public Declare Function PrintRSSBarcode_x86 Lib "BXLLAPI.dll" Alias "PrintRSSBarcode" (ByVal nHorizontalPos As Long, _
                                                 ByVal nVerticalPos As Long, _

@@ -32,7 +32,7 @@
 #define B(x) ((x) != 0)
 
 typedef int BOOL;
-typedef long long LONG; /* a VB Long */
+typedef int LONG; /* the DLL's 32-bit LONG; the x64 module's Long takes a whole 8-byte slot, read here as its low half */
 #ifdef BXL_X64
 typedef char **REFSTR; /* a ByRef String: a pointer to a BSTR of ANSI bytes */
 #define REF(s) (*(s))
@@ -345,52 +345,52 @@ API BOOL PrintDataMatrix(int x, int y, int size, BOOL reverse, int rotation, con
 
 API BOOL PrintAztec(LONG x, LONG y, LONG size, LONG extendedChannel, LONG eccSymbol, LONG menuSymbol,
                     LONG numberOfSymbols, LONG optionalId, LONG rotation, REFSTR data) {
-    return line("PrintAztec,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, size, extendedChannel, eccSymbol,
+    return line("PrintAztec,%d,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, size, extendedChannel, eccSymbol,
                 menuSymbol, numberOfSymbols, optionalId, rotation, REF(data));
 }
 
 API BOOL PrintCode49(LONG x, LONG y, LONG narrow, LONG wide, LONG height, LONG hri, LONG starting, LONG rotation,
                      REFSTR data) {
-    return line("PrintCode49,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, narrow, wide, height, hri, starting,
+    return line("PrintCode49,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, narrow, wide, height, hri, starting,
                 rotation, REF(data));
 }
 
 API BOOL PrintCODABLOCK(LONG x, LONG y, LONG narrow, LONG wide, LONG height, LONG security, LONG dataColumns,
                         REFSTR mode, LONG rowsEncode, LONG rotation, REFSTR data) {
-    return line("PrintCODABLOCK,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s,%lld,%lld,%s", x, y, narrow, wide, height,
+    return line("PrintCODABLOCK,%d,%d,%d,%d,%d,%d,%d,%s,%d,%d,%s", x, y, narrow, wide, height,
                 security, dataColumns, REF(mode), rowsEncode, rotation, REF(data));
 }
 
 API BOOL PrintMicroPDF(LONG x, LONG y, LONG moduleWidth, LONG barHeight, LONG mode, LONG rotation, REFSTR data) {
-    return line("PrintMicroPDF,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, moduleWidth, barHeight, mode, rotation,
+    return line("PrintMicroPDF,%d,%d,%d,%d,%d,%d,%s", x, y, moduleWidth, barHeight, mode, rotation,
                 REF(data));
 }
 
 API BOOL PrintIMB(LONG x, LONG y, LONG rotation, LONG hri, REFSTR data) {
-    return line("PrintIMB,%lld,%lld,%lld,%lld,%s", x, y, rotation, hri, REF(data));
+    return line("PrintIMB,%d,%d,%d,%d,%s", x, y, rotation, hri, REF(data));
 }
 
 API BOOL PrintMSIBarcode(LONG x, LONG y, LONG narrow, LONG wide, LONG height, LONG checkDigit, LONG checkDigitHri,
                          LONG rotation, LONG hri, REFSTR data) {
-    return line("PrintMSIBarcode,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, narrow, wide, height,
+    return line("PrintMSIBarcode,%d,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, narrow, wide, height,
                 checkDigit, checkDigitHri, rotation, hri, REF(data));
 }
 
 API BOOL PrintPlesseyBarcode(LONG x, LONG y, LONG narrow, LONG wide, LONG height, LONG checkDigitHri, LONG rotation,
                              LONG hri, REFSTR data) {
-    return line("PrintPlesseyBarcode,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, narrow, wide, height,
+    return line("PrintPlesseyBarcode,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, narrow, wide, height,
                 checkDigitHri, rotation, hri, REF(data));
 }
 
 API BOOL PrintTLC39Barcode(LONG x, LONG y, LONG narrow, LONG wide, LONG height, LONG pdf417Height,
                            LONG pdf417NarrowWidth, LONG rotation, REFSTR data) {
-    return line("PrintTLC39Barcode,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, narrow, wide, height,
+    return line("PrintTLC39Barcode,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, narrow, wide, height,
                 pdf417Height, pdf417NarrowWidth, rotation, REF(data));
 }
 
 API BOOL PrintRSSBarcode(LONG x, LONG y, LONG rssType, LONG magnification, LONG separatorHeight, LONG barcodeHeight,
                          LONG segmentWidth, LONG rotation, REFSTR data) {
-    return line("PrintRSSBarcode,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%lld,%s", x, y, rssType, magnification,
+    return line("PrintRSSBarcode,%d,%d,%d,%d,%d,%d,%d,%d,%s", x, y, rssType, magnification,
                 separatorHeight, barcodeHeight, segmentWidth, rotation, REF(data));
 }
 
